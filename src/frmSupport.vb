@@ -1,0 +1,3 @@
+Public Class frmSupport
+
+End Class
