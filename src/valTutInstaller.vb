@@ -107,7 +107,7 @@ Public Class valTutInstaller
         exeName = "garreriaFSA.exe"
         Try
             iniText = downloadTextFile(strGARRERIAPath & valTutIniFile, myProxy, myWebProxy)
-            iniFile = Split(iniText, Environment.NewLine)
+            If iniText <> "" Then iniFile = Split(iniText, Environment.NewLine)
         Catch ex As Exception
             iniFile = Nothing
         End Try
