@@ -377,7 +377,7 @@ Module garreriaCommon
     End Sub
 
     Public Sub set_gridText(ByVal grd As DataGridView, ByVal iRow As Integer, ByVal iCol As Integer, ByVal strText As String)
-        If grd.RowCount >= iRow And grd.ColumnCount >= iCol Then
+        If grd.RowCount > iRow And grd.ColumnCount > iCol Then
             grd(iCol, iRow).Value = strText
         End If
 

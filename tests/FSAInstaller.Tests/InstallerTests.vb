@@ -15,7 +15,7 @@ Public Class InstallerTests
     End Function
 
     <Fact>
-    Public Sub StartUpChoosesPrimaryServerReadsListAndLogsEachStep()
+    Public Sub StartUpChoosesPrimaryServerReadsListAndLogsEachStepInConnectionLog()
         Using f = OpenInstaller()
             Assert.Equal("Ready", f.lblStatus.Text)
             Assert.Equal("http://www.primary-server.example/", strGARRERIAPath)
