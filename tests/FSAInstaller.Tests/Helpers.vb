@@ -58,9 +58,10 @@ Friend Module Helpers
         End Try
     End Sub
 
-    ' Runs an action while a server name is missing from /etc/hosts, so that its server doesn't answer.
+    ' Runs an action while a server name is missing from /etc/hosts (and its open connections closed), so that its server doesn't answer.
     Friend Sub WithoutHostName(name As String, action As Action)
         ServicePointManager.DnsRefreshTimeout = 0
+        ServicePointManager.FindServicePoint(New Uri("http://" & name & "/")).CloseConnectionGroup("")
         Dim hosts As String = File.ReadAllText("/etc/hosts")
         File.WriteAllText("/etc/hosts", hosts.Replace(" " & name, ""))
         Try
