@@ -85,6 +85,7 @@ Public Class InstallerTests
 
     <Fact>
     Public Sub StopCancelsDownloadInProgress()
+        Dim status As String
         If Directory.Exists(tempFolder) Then Directory.Delete(tempFolder, True)
         Using f = OpenInstaller()
             ' A person's click on Stop, as soon as the download shows it.
@@ -96,9 +97,10 @@ Public Class InstallerTests
             stopper.Start()
             f.btnUpgrade.PerformClick()
             stopper.Join()
-            Assert.Equal("Download cancelled", f.lblStatus.Text)
+            status = f.lblStatus.Text
         End Using
         Assert.Equal(0, EndModule())
+        Assert.Equal("Download cancelled", status)
     End Sub
 
     <Fact>
