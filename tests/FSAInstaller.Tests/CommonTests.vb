@@ -5,15 +5,12 @@ Imports System.IO
 Public Class CommonTests
     Private Shared Function ClickOnDialog(ask As Func(Of MsgBoxResult), button As Func(Of frmMsgBox, Button)) As MsgBoxResult
         Dim result As MsgBoxResult
-        Using t As New Timer With {.Interval = 20}
-            AddHandler t.Tick, Sub()
-                                   For Each d In Application.OpenForms.OfType(Of frmMsgBox).ToList()
-                                       button(d).PerformClick()
-                                   Next
-                               End Sub
-            t.Start()
-            result = ask()
-        End Using
+        WhileDialogsClosed(Sub() result = ask(),
+                           Sub()
+                               For Each d In Application.OpenForms.OfType(Of frmMsgBox).ToList()
+                                   button(d).PerformClick()
+                               Next
+                           End Sub)
         Return result
     End Function
 
