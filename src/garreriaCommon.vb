@@ -236,7 +236,7 @@ Module garreriaCommon
         g = cmb.CreateGraphics
 
         For i = 0 To nCount - 1
-            nTemp = g.MeasureString(cmb.Items(i), cmb.Font).Width
+            nTemp = g.MeasureString(cmb.GetItemText(cmb.Items(i)), cmb.Font).Width
             If nTemp > nMax Then nMax = nTemp
         Next
         cmb.Width = nMax + 25
@@ -704,7 +704,7 @@ Module garreriaCommon
         Dim SecondsSince1970 As Integer = BitConverter.ToInt32(b, i + LinkerTimestampOffset)
         Dim dt As New DateTime(1970, 1, 1, 0, 0, 0)
         dt = dt.AddSeconds(SecondsSince1970)
-        dt = dt.AddHours(TimeZone.CurrentTimeZone.GetUtcOffset(dt).Hours)
+        dt = dt.Add(TimeZone.CurrentTimeZone.GetUtcOffset(dt))
         Return dt
     End Function
 
@@ -760,8 +760,10 @@ Module garreriaCommon
             hResp = hReq.GetResponse
 
             If hResp.StatusCode = HttpStatusCode.OK Then
+                hResp.Close()
                 Return True
             Else
+                hResp.Close()
                 Return False
             End If
         Catch ex As Exception

@@ -103,8 +103,15 @@ Public Class CommonTests
         Assert.Equal("", readTextFileFast(name))
         File.Delete(name)
         Assert.Equal("", readFile(name))
-        Dim built As Date = RetrieveLinkerTimestamp(GetType(valTutInstaller).Assembly.Location)
-        Assert.InRange(built, Now.AddDays(-1), Now.AddMinutes(1))
+        Environment.SetEnvironmentVariable("TZ", "Asia/Kolkata")
+        CultureInfo.CurrentCulture.ClearCachedData()
+        Try
+            Dim exe As String = GetType(valTutInstaller).Assembly.Location
+            Assert.InRange(File.GetLastWriteTime(exe) - RetrieveLinkerTimestamp(exe), TimeSpan.Zero, TimeSpan.FromMinutes(5))
+        Finally
+            Environment.SetEnvironmentVariable("TZ", Nothing)
+            CultureInfo.CurrentCulture.ClearCachedData()
+        End Try
     End Sub
 
     <Fact>

@@ -110,7 +110,7 @@ Public Class ControlsTests
                 paintDisplayLabel(30, New PaintEventArgs(g, New Rectangle(0, 0, 100, 40)), lbl, "Ready", Color.Navy, Color.White, True, False)
                 Assert.True(canvas.GetPixel(1, 1).GetBrightness() < canvas.GetPixel(1, 38).GetBrightness())
             End Using
-            cmb.Items.Add("A rather long financial statement name")
+            cmb.Items.AddRange({"Net sales", New comboBoxItems With {.strItem = "A rather long financial statement name"}})
             autoSizeComboBoxA(cmb)
             Assert.True(cmb.Width > 150)
         End Using

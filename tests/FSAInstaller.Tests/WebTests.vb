@@ -47,7 +47,7 @@ Public Class WebTests
         Dim missing As String = Nothing
         WhileDialogsClosed(Sub() missing = downloadTextFile(list & ".missing", Nothing, Nothing))
         Assert.Equal("", missing)
-        Assert.True(websiteAvailable("http://www.primary-server.example/"))
+        Assert.All({1, 2, 3}, Sub(n) Assert.True(websiteAvailable("http://www.primary-server.example/")))
         Assert.False(websiteAvailable(list & ".missing"))
         Assert.False(isInternetConnected())
     End Sub
