@@ -32,6 +32,7 @@ Module ServerStub
 
     Private Sub Answer(ctx As HttpListenerContext, folder As String)
         Dim urlPath As String = Uri.UnescapeDataString(ctx.Request.Url.AbsolutePath)
+        Dim served As String = Path.Combine(folder, urlPath.TrimStart("/"c))
         Dim data As Byte()
         If ctx.Request.HttpMethod = "POST" AndAlso urlPath.Equals(soapEndpoint, StringComparison.OrdinalIgnoreCase) Then
             data = Text.Encoding.UTF8.GetBytes(SoapAnswer(ctx))
@@ -39,8 +40,8 @@ Module ServerStub
         ElseIf urlPath = "/" Then
             data = Text.Encoding.ASCII.GetBytes("<html><body>GARRERIA server stand-in</body></html>")
             ctx.Response.ContentType = "text/html"
-        ElseIf File.Exists(Path.Combine(folder, urlPath.TrimStart("/"c))) Then
-            data = File.ReadAllBytes(Path.Combine(folder, urlPath.TrimStart("/"c)))
+        ElseIf File.Exists(served) Then
+            data = File.ReadAllBytes(served)
         Else
             ctx.Response.StatusCode = 404
             data = Text.Encoding.ASCII.GetBytes("Not found")
