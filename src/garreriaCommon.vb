@@ -239,6 +239,7 @@ Module garreriaCommon
             nTemp = g.MeasureString(cmb.GetItemText(cmb.Items(i)), cmb.Font).Width
             If nTemp > nMax Then nMax = nTemp
         Next
+        g.Dispose()
         cmb.Width = nMax + 25
 
     End Sub
@@ -411,6 +412,7 @@ Module garreriaCommon
             client.Dispose()
             Return True
         Catch ex As Exception
+            client.Dispose()
             If boolVerbose Then
                 myMsgBox("Unable to download file: " & Environment.NewLine & saveName & Environment.NewLine & ex.Message, vbInformation)
 
@@ -443,6 +445,7 @@ Module garreriaCommon
             client.Dispose()
             Return rawHTML
         Catch ex As Exception
+            client.Dispose()
             myMsgBox("Unable to download file: " & ex.Message, vbInformation)
             Return ""
         End Try
@@ -926,6 +929,7 @@ Module garreriaCommon
                     End If
                 Catch ex As Exception
                 End Try
+                frmMsg.Hide()
                 strGARRERIAPath = "http://www.primary-site.example/"
             End If
 
@@ -947,6 +951,7 @@ Module garreriaCommon
             StripToChar = zTxt
         ElseIf p = 1 Then
             StripToChar = ""
+            zTxt = Mid(zTxt, l + 1)
         Else
             StripToChar = Left(zTxt, p - 1)
             If p + l - 1 >= Len(zTxt) Then
@@ -1104,6 +1109,7 @@ Module garreriaCommon
         Do
             font = New Font(rtf.Font.FontFamily, fMax)
             sText = g.MeasureString(strText, font, rtf.Width, stringFormat)
+            font.Dispose()
             If sText.Height > sMax.Height Then
                 fMax = 0.99F * fMax
                 iTime += 1
@@ -1114,6 +1120,8 @@ Module garreriaCommon
                 Exit Do
             End If
         Loop While 1 = 1
+        g.Dispose()
+        stringFormat.Dispose()
 
         Return fMax
 
@@ -1145,11 +1153,12 @@ Module garreriaCommon
             stringFormat.LineAlignment = StringAlignment.Near
         End If
         Dim rectf As New RectangleF(0, 0, lbl.Width, lbl.Height)
-        Dim font As Font
+        Dim font As Font = Nothing
 
         Dim iTime As Integer = 0
         Dim sText As SizeF
         Do
+            If font IsNot Nothing Then font.Dispose()
             font = New Font(lbl.Font.FontFamily, fMax)
             sText = g.MeasureString(strText, font, lbl.Width, stringFormat)
             If sText.Height > sMax.Height Then
@@ -1164,6 +1173,10 @@ Module garreriaCommon
         Loop While 1 = 1
 
         g.DrawString(strText, font, mBrush, rectf, stringFormat)
+        font.Dispose()
+        mBrush.Dispose()
+        stringFormat.Dispose()
+        lgBrush.Dispose()
 
     End Sub
 
@@ -1309,7 +1322,9 @@ Module garreriaCommon
         Dim g2 As Graphics = Graphics.FromImage(bm2)
         g2.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
         g2.DrawString(strDraw, fnt, brsh, x, y)
+        Dim bmOld As Image = pBox.Image
         pBox.Image = bm2
+        If bmOld IsNot Nothing Then bmOld.Dispose()
         g2.Dispose()
     End Sub
 
@@ -1489,6 +1504,7 @@ Module garreriaCommon
         f.StartPosition = FormStartPosition.CenterScreen
         f.ShowDialog()
         myMsgBox = f.mResult
+        f.Dispose()
         f = Nothing
 
     End Function

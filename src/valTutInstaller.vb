@@ -107,7 +107,7 @@ Public Class valTutInstaller
         exeName = "garreriaFSA.exe"
         Try
             iniText = downloadTextFile(strGARRERIAPath & valTutIniFile, myProxy, myWebProxy)
-            If iniText <> "" Then iniFile = Split(iniText, Environment.NewLine)
+            iniFile = iniText.Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         Catch ex As Exception
             iniFile = Nothing
         End Try
@@ -360,7 +360,7 @@ Public Class valTutInstaller
                 fn = fn.Replace("\\", "\")
                 fe = valTutExePath & ln
                 fe = strGARRERIAPath & fe.Replace("//", "/")
-                lblFileName.Tag = "File " & i & " of " & iniFile.GetUpperBound(0).ToString
+                lblFileName.Tag = "File " & i + 1 & " of " & iniFile.Length
                 lblFileName.Refresh()
                 Dim boolDL As Boolean
                 boolDL = True
@@ -406,10 +406,15 @@ Public Class valTutInstaller
                     End If
 
                     AddHandler wc.DownloadProgressChanged, AddressOf DownloadProgress
+                    Dim dlDone As Boolean = False, dlError As Exception = Nothing
+                    AddHandler wc.DownloadFileCompleted, Sub(s, ev)
+                                                             dlError = ev.Error
+                                                             dlDone = True
+                                                         End Sub
                     Try
 
                         wc.DownloadFileAsync(New Uri(fe), fn)
-                        While wc.IsBusy
+                        While Not dlDone
                             Application.DoEvents()
 
                             If boolStop = True Then
@@ -423,6 +428,7 @@ Public Class valTutInstaller
                                 Exit Sub
                             End If
                         End While
+                        If dlError IsNot Nothing Then Throw dlError
 
                     Catch ex As WebException
                         MsgBox("Unable to download : " & fn & ".  If the program does not launch, please go to www.primary-server.example", vbInformation)

@@ -85,6 +85,9 @@ Public Class CommonTests
         Assert.Equal("name", StripToChar(rest, "="))
         Assert.Equal("value", rest)
         Assert.Equal("value", StripToChar(rest, "="))
+        rest = "=value"
+        Assert.Equal("", StripToChar(rest, "="))
+        Assert.Equal("value", rest)
         Assert.Equal("a-b-c", RegExpReplace("a1b22c", "\d+", "-"))
         Assert.Equal(4.0F, LCS("ABCBDAB", "BDCABA"))
         Dim m = createMatrix(2, 2, "x" & ChrW(&H1F) & "1" & ChrW(&H1F) & "2" & ChrW(&H1F) & "3")

@@ -74,13 +74,24 @@ Public Class InstallerTests
     End Sub
 
     <Fact>
-    Public Sub DownloadAndRunSaysSoWhenListCannotBeDownloaded()
+    Public Sub DownloadAndRunSaysSoWhenListOrAListedFileCannotBeDownloaded()
         Using f = OpenInstaller()
             strGARRERIAPath = "http://www.primary-server.example/no-such-folder/"
             WhileDialogsClosed(AddressOf f.btnUpgrade.PerformClick)
             Assert.StartsWith("Unable to run upgrade, required file could not be downloaded", f.lblStatus.Text)
+            ' A listed file that the server doesn't have: a message says so, then the module starts.
+            strGARRERIAPath = "http://www.primary-server.example/"
+            Dim page As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/www/public/modules/valuationTutor/FSAFiles/fsa.htm")
+            Dim dialogs As Integer = 0
+            File.Move(page, page & ".hidden")
+            Try
+                WhileDialogsClosed(AddressOf f.btnUpgrade.PerformClick, Sub() dialogs += Application.OpenForms.Cast(Of Form).Count(Function(d) d.Modal))
+            Finally
+                File.Move(page & ".hidden", page)
+            End Try
+            Assert.Equal(1, EndModule())
+            Assert.Equal(1, dialogs)
         End Using
-        Assert.Equal(0, EndModule())
     End Sub
 
     <Fact>
