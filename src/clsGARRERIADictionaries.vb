@@ -35,7 +35,7 @@ Public Class clsGARRERIAHashList
 
     Public Function values() As Collections.ICollection
 
-        Return (Me.BaseGetAllValues())
+        Return Me.BaseGetAllValues()
 
     End Function
 

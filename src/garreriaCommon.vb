@@ -77,7 +77,7 @@ Module garreriaCommon
 
             If nBytes = 0 Then Return ""
 
-            Do While (nBytes) > 0
+            Do While nBytes > 0
                 sb.Append(buffer, 0, nBytes)
                 nBytes = reader.Read(buffer, 0, BLOCKSIZE)
             Loop
@@ -194,10 +194,8 @@ Module garreriaCommon
     End Function
 
     Private Function IPWhatsMyIP(ByVal wc As System.Net.WebClient) As String
-        Dim RawHTML As String
         Try
-            RawHTML = System.Text.Encoding.ASCII.GetString(wc.DownloadData("http://automation.whatismyip.com/n09230945.asp"))
-            Return RawHTML
+            Return System.Text.Encoding.ASCII.GetString(wc.DownloadData("http://automation.whatismyip.com/n09230945.asp"))
         Catch ex As Exception
             Return ""
         End Try
@@ -222,9 +220,7 @@ Module garreriaCommon
     End Function
 
     Public Function getDomainName() As String
-        Dim f As System.Net.NetworkInformation.IPGlobalProperties
-        f = System.Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties()
-        Return f.DomainName
+        Return System.Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().DomainName
     End Function
 
     Public Sub autoSizeComboBoxA(ByVal cmb As System.Windows.Forms.ComboBox)
@@ -664,18 +660,15 @@ Module garreriaCommon
 
 
     Public Function myToLong(ByVal xData As Object) As Long
-        Dim x As Double = myToDouble(xData)
-        Return x
+        Return myToDouble(xData)
     End Function
 
     Public Function myToSingle(ByVal xData As Object) As Single
-        Dim x As Double = myToDouble(xData)
-        Return x
+        Return myToDouble(xData)
     End Function
 
     Public Function myToInteger(ByVal xData As Object) As Integer
-        Dim x As Double = myToDouble(xData)
-        Return x
+        Return myToDouble(xData)
     End Function
 
     Public Function setNoYes(ByVal xData As Object) As String
@@ -1100,7 +1093,6 @@ Module garreriaCommon
         Dim stringFormat As New StringFormat()
         stringFormat.Alignment = StringAlignment.Center
         stringFormat.LineAlignment = StringAlignment.Center
-        Dim rectf As New RectangleF(0, 0, rtf.Width, rtf.Height)
         Dim g As Graphics = rtf.CreateGraphics
         Dim font As Font
 
@@ -1211,12 +1203,11 @@ Module garreriaCommon
         Dim blue As Byte = 255
         ' determine if we can add d to the color, and if so, do so;
         ' otherwise default to 255
-        If (CInt(c.R) + d <= 255) Then red = CType(c.R + d, Byte)
-        If (CInt(c.G) + d <= 255) Then green = CType(c.G + d, Byte)
-        If (CInt(c.B) + d <= 255) Then blue = CType(c.B + d, Byte)
+        If (CInt(c.R) + d <= 255) Then red = c.R + d
+        If (CInt(c.G) + d <= 255) Then green = c.G + d
+        If (CInt(c.B) + d <= 255) Then blue = c.B + d
         ' return the resulting color
-        Dim ret As Color = Color.FromArgb(red, green, blue)
-        Return ret
+        Return Color.FromArgb(red, green, blue)
     End Function
 
     Public Function getDarkColor(ByVal c As Color, ByVal d As Byte) As Color
@@ -1225,20 +1216,15 @@ Module garreriaCommon
         Dim blue As Byte = 0
         ' determine if we can remove d from the color, and if so, do so;
         ' otherwise default to 0
-        If c.R > d Then red = CType(c.R - d, Byte)
-        If c.G > d Then green = CType(c.G - d, Byte)
-        If c.B > d Then blue = CType(c.B - d, Byte)
+        If c.R > d Then red = c.R - d
+        If c.G > d Then green = c.G - d
+        If c.B > d Then blue = c.B - d
         ' return the resulting color
-        Dim ret As Color = Color.FromArgb(red, green, blue)
-        Return ret
+        Return Color.FromArgb(red, green, blue)
     End Function
 
     Public Function getComplementaryColor(ByVal clr As Color) As Color
-        Dim red As Byte = clr.R
-        Dim green As Byte = clr.G
-        Dim blue As Byte = clr.B
-        Dim ret As Color = Color.FromArgb(255 - red, 255 - green, 255 - blue)
-        Return ret
+        Return Color.FromArgb(255 - clr.R, 255 - clr.G, 255 - clr.B)
     End Function
 
     Public Function getPieColorCycle(ByVal iColor As Integer) As Color
@@ -1395,8 +1381,7 @@ Module garreriaCommon
 
     Public Function RegExpReplace(ByVal Str As String, ByVal strPattern As String, _
                                   ByVal strReplacement As String) As String
-        Dim varRegEx As New Regex(strPattern)
-        Return varRegEx.Replace(Str, strReplacement)
+        Return Regex.Replace(Str, strPattern, strReplacement)
 
     End Function
 
@@ -1407,7 +1392,6 @@ Module garreriaCommon
         Dim iCount As Integer
         Dim arrDots() As String
         Dim iCount2 As Integer
-        Dim iDots As Integer
 
         strHostName = Dns.GetHostName()
 
