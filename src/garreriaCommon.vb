@@ -256,8 +256,8 @@ Module garreriaCommon
 
         Dim chars1(0 To max_length) As String
         Dim chars2(0 To max_length) As String
-        Dim xiang1(0 To max_length, 0 To max_length) As Integer
-        Dim xiang2(0 To max_length, 0 To max_length) As Integer
+        Dim lcsLength(0 To max_length, 0 To max_length) As Integer
+        Dim lcsDirection(0 To max_length, 0 To max_length) As Integer
 
         If str1_length > str2_length Then
             For count_1 = 0 To str1_length - 1
@@ -278,20 +278,20 @@ Module garreriaCommon
         For count_1 = 1 To max_length
             For count_2 = 1 To min_length
                 If chars1(count_1 - 1) = chars2(count_2 - 1) Then
-                    xiang1(count_1, count_2) = xiang1(count_1 - 1, count_2 - 1) + 1
-                    xiang2(count_1, count_2) = 1
+                    lcsLength(count_1, count_2) = lcsLength(count_1 - 1, count_2 - 1) + 1
+                    lcsDirection(count_1, count_2) = 1
                 Else
-                    If xiang1(count_1 - 1, count_2) >= xiang1(count_1, count_2 - 1) Then
-                        xiang1(count_1, count_2) = xiang1(count_1 - 1, count_2)
-                        xiang2(count_1, count_2) = 2
+                    If lcsLength(count_1 - 1, count_2) >= lcsLength(count_1, count_2 - 1) Then
+                        lcsLength(count_1, count_2) = lcsLength(count_1 - 1, count_2)
+                        lcsDirection(count_1, count_2) = 2
                     Else
-                        xiang1(count_1, count_2) = xiang1(count_1, count_2 - 1)
-                        xiang2(count_1, count_2) = 3
+                        lcsLength(count_1, count_2) = lcsLength(count_1, count_2 - 1)
+                        lcsDirection(count_1, count_2) = 3
                     End If
                 End If
             Next
         Next
-        LCS = xiang1(max_length, min_length)
+        LCS = lcsLength(max_length, min_length)
     End Function
 
     Public Sub grdCopySelection(ByVal DataGridView1 As System.Windows.Forms.DataGridView)
