@@ -23,7 +23,7 @@ Public Class valTutInstaller
     Private iniLog As New List(Of String)
     Private fLog As frmSupport
 
-    Private Sub frmGARRERIAInstaller_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+    Private Sub valTutInstaller_Load(sender As Object, e As System.EventArgs) Handles Me.Load
 
         lblFileName.Visible = False
 
@@ -373,11 +373,11 @@ Public Class valTutInstaller
                         request = DirectCast(WebRequest.Create(New Uri(fe)), HttpWebRequest)
                         request.Timeout = 1000
                         response = DirectCast(request.GetResponse(), HttpWebResponse)
-                        Dim fileSize, fileSize2 As Long
-                        fileSize2 = CType(response.ContentLength, Long)
+                        Dim localSize, serverSize As Long
+                        serverSize = CType(response.ContentLength, Long)
                         Dim info As New FileInfo(fn)
-                        fileSize = info.Length
-                        If fileSize = fileSize2 Then
+                        localSize = info.Length
+                        If localSize = serverSize Then
                             boolDL = False
                         End If
                         response.Close()
