@@ -97,7 +97,7 @@ Public Class valTutInstaller
 
         End Try
 
-        WebBrowser1.Navigate(strGARRERIAPath & "public/modules/valuationTutor/FSAFiles/fsa.htm")
+        WebBrowser1.Navigate(strGARRERIAPath & valTutExePath & "fsa.htm")
         iniLog.Add("Initialization complete")
     End Sub
 
@@ -140,9 +140,7 @@ Public Class valTutInstaller
         Else
             Try
                 setlabeltext(lblStatus, "Connecting to GARRERIA Server...", Color.Navy, Color.White)
-                Dim strTemp As String
-                strTemp = downloadTextFile("http://www.primary-server.example", myProxy, myWebProxy)
-                If strTemp <> "" Then
+                If downloadTextFile("http://www.primary-server.example", myProxy, myWebProxy) <> "" Then
                     strGARRERIAPath = "http://www.primary-server.example/"
                     Exit Sub
                 End If
@@ -151,9 +149,7 @@ Public Class valTutInstaller
             End Try
             Try
                 setlabeltext(lblStatus, "Unable to connect to primary-server.example, connecting to backup-server.example ...", Color.DarkMagenta, Color.White)
-                Dim strTemp As String
-                strTemp = downloadTextFile("http://www.backup-server.example", myProxy, myWebProxy)
-                If strTemp <> "" Then
+                If downloadTextFile("http://www.backup-server.example", myProxy, myWebProxy) <> "" Then
                     strGARRERIAPath = "http://www.backup-server.example/"
                     Exit Sub
                 End If
@@ -242,7 +238,7 @@ Public Class valTutInstaller
     Private Function isRunning(strProcessName As String) As Boolean
         Dim p As Process
         Dim ps As Process()
-        ps = (Process.GetProcesses)
+        ps = Process.GetProcesses
         strProcessName = Path.GetFileName(strProcessName)
         strProcessName = Path.GetFileNameWithoutExtension(strProcessName)
         For Each p In ps
@@ -257,7 +253,7 @@ Public Class valTutInstaller
     Private Function appMainWindowHandle(strProcessName As String) As Long
         Dim p As Process
         Dim ps As Process()
-        ps = (Process.GetProcesses)
+        ps = Process.GetProcesses
         strProcessName = Path.GetFileName(strProcessName)
         strProcessName = Path.GetFileNameWithoutExtension(strProcessName)
         For Each p In ps
@@ -374,7 +370,7 @@ Public Class valTutInstaller
                         request.Timeout = 1000
                         response = DirectCast(request.GetResponse(), HttpWebResponse)
                         Dim localSize, serverSize As Long
-                        serverSize = CType(response.ContentLength, Long)
+                        serverSize = response.ContentLength
                         Dim info As New FileInfo(fn)
                         localSize = info.Length
                         If localSize = serverSize Then
